@@ -40,6 +40,9 @@ Public Class NoteView
     Private checks As Boolean
     Private icons As Boolean
 
+    ' The file arguments from Main, without the program path
+    Public Property CommandLineArgs As String()
+
     Public Sub New()
         MyBase.New()
 
@@ -99,12 +102,12 @@ Public Class NoteView
         ignoreChange = False
 
         ' Handle the command line arguments, if any
-        Dim args As String() = System.Environment.GetCommandLineArgs()
-        ' args(0) is the program path, so a length of 2 means exactly one file argument. Any other
+        Dim args As String() = CommandLineArgs
+        ' args holds no program path, so a length of 1 means exactly one file argument. Any other
         ' count falls back to the launch preference.
-        If args.Length = 2 Then
+        If args.Length = 1 Then
             ' Load that file, but check that it's ok first
-            Dim tname As String = args(1)
+            Dim tname As String = args(0)
             If System.IO.File.Exists(tname) Then
                 fileName = tname
                 OpenFile(fileName)

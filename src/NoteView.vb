@@ -100,6 +100,8 @@ Public Class NoteView
         Me.DocCheckboxes = False
         Me.DocIcons = True
         ignoreChange = False
+        ' Start as an empty document does, with the note buttons of the toolbar disabled
+        NewFile()
 
         ' Handle the command line arguments, if any
         Dim args As String() = CommandLineArgs
@@ -611,8 +613,8 @@ Quit:   Return newnote
                 End If
             End While
 
-            ' If the root was never found, there were problems reading the document
-            If Not foundRoot Then
+            ' If the root was never found, and no other version was, there were problems reading the document
+            If Not foundRoot AndAlso result = 0 Then
                 result = 1
             End If
 

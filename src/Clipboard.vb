@@ -52,12 +52,11 @@ Public Class Clipboard
                 EmptyClipboard()
                 ' One extra character holds the terminator: "abc" with two-byte chars needs
                 ' (3+1)*2 = 8 bytes.
-                Dim ptrCopy As IntPtr = LocalAlloc(0, (Value.ToCharArray().Length + 1) * _
-                            Marshal.SystemDefaultCharSize)
-                If ptrCopy.ToInt32() > 0 Then
+                Dim ptrCopy As IntPtr = LocalAlloc(0, (Value.ToCharArray().Length + 1) * 2)
+                If ptrCopy <> IntPtr.Zero Then
                     Marshal.Copy(Value.ToCharArray(), 0, ptrCopy, Value.Length)
                     ' Writes the null terminator after the last character, at byte 6 for "abc".
-                    Marshal.WriteInt16(ptrCopy, Value.Length * Marshal.SystemDefaultCharSize, 0S)
+                    Marshal.WriteInt16(ptrCopy, Value.Length * 2, 0S)
                     SetClipboardData(CF_UNICODETEXT, ptrCopy)
                 End If
                 CloseClipboard()

@@ -8,11 +8,11 @@ Public Module Driver
 
     Public ReadOnly PrefsFile As String = Path.Combine(Application.StartupPath, "Noterrific Prefs.xml")
 
-    ' A document with nesting, icons, checked and expanded notes; B follows the deeper A1a.
+    ' A document with nesting, icons, checked and expanded notes; A2 and B follow the deeper A1a.
     Public Const Sample As String = "<NoterrificDocument version=""0.5"" checkboxes=""Yes"" icons=""Yes"" uidx=""7"">" &
         "<NoteList><Note icon=""5"" name=""A"" uid=""1"" checked=""Yes"" expanded=""Yes"">" &
         "<Note icon=""0"" name=""A1"" uid=""2"" checked=""No"" expanded=""No""><Note name=""A1a"" uid=""3"" /></Note>" &
-        "</Note><Note name=""B"" uid=""4"" /></NoteList>" &
+        "<Note name=""A2"" uid=""5"" /></Note><Note name=""B"" uid=""4"" /></NoteList>" &
         "<NoteContent><Content uid=""1"">alpha</Content><Content uid=""4"">beta</Content></NoteContent></NoterrificDocument>"
 
     ' What each answered dialog said: a message box's text, else the form's title.
@@ -20,8 +20,8 @@ Public Module Driver
     Private ReadOnly Steps As New Queue(Of Action(Of Form))
     Private WithEvents Ticker As New Timer With {.Interval = 50}
 
-    Public Function Start(ParamArray args As String()) As Global.Noterrific.NoteView
-        Dim view As New Global.Noterrific.NoteView()
+    Public Function Start(ParamArray args As String()) As NoteView
+        Dim view As New NoteView()
         view.CommandLineArgs = args
         view.Show()
         Return view
@@ -44,7 +44,7 @@ Public Module Driver
         File.WriteAllText(PrefsFile, xml & "</NoterrificPrefs>")
     End Sub
 
-    ' The tree as text: "A(A1(A1a)),B".
+    ' The tree as text: "A(A1(A1a),A2),B".
     Public Function Titles(nodes As TreeNodeCollection) As String
         Return String.Join(",", nodes.Cast(Of TreeNode)().Select(
             Function(n) n.Text & If(n.Nodes.Count > 0, "(" & Titles(n.Nodes) & ")", "")))
@@ -84,23 +84,24 @@ Public Module Driver
     ' Titles a note in its Properties dialog and clicks Okay.
     Public Function Title(name As String) As Action(Of Form)
         Return Sub(f)
-                   Dim props As Global.Noterrific.Properties = f
+                   Dim props As Properties = f
                    props.Text_Name.Text = name
                    props.Btn_Okay.PerformClick()
                End Sub
     End Function
 
     ' Clicks a toolbar button by position, as the toolbar does.
-    Public Sub Tool(view As Global.Noterrific.NoteView, index As Integer)
+    Public Sub Tool(view As NoteView, index As Integer)
         GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(
             view.ToolBar, {New ToolBarButtonClickEventArgs(view.ToolBar.Buttons(index))})
     End Sub
 
-    ' Whether the document counts as modified: New File then asks to save (answered Cancel).
-    Public Function Modified(view As Global.Noterrific.NoteView) As Boolean
+    ' Whether the document counts as modified: Open File then asks to save first, else it shows
+    ' the open dialog; either is cancelled.
+    Public Function Modified(view As NoteView) As Boolean
         Answer(Press(DialogResult.Cancel))
-        view.MMI_New.PerformClick()
-        Return Said.Count = 1
+        view.MMI_Open.PerformClick()
+        Return Said(0) <> "Open"
     End Function
 
 End Module

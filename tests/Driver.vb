@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Drives the program as a user does: the main window shown as Main shows it, modal dialogs
 ''' answered from a timer, documents and preferences written to disk beforehand.

@@ -80,9 +80,10 @@ Partial Public Class Properties
         ModNode = ntn
         Me.Text_Name.Text = ntn.Text
         Me.IconIndex = ntn.ImageIndex
-        ' If Value is already 0, no ValueChanged fires and RedrawIcons does not run, so the
-        ' highlight is placed by hand below.
+        ' If Value is already 0, no ValueChanged fires and RedrawIcons does not run, so the old
+        ' highlight is hidden and the new one placed by hand below.
         Me.Scroll_Icons.Value = 0
+        Me.Hilighter.Visible = False
         If IconIndex < 11 Then
             Me.Hilighter.SendToBack()
             Me.PB_IconArray(IconIndex).BringToFront()

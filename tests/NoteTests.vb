@@ -65,12 +65,18 @@ Public Class NoteTests
 
     <Fact>
     Public Sub PropertiesSetDateTitleAndTheClickedIcon()
-        Dim view = Start(Doc())
-        Dim note As TreeNode = view.NoteList.Nodes(0)
+        Dim view = Start(Doc(Sample.Replace("icon=""0""", "icon=""30""")))
+        view.NoteList.SelectedNode = view.NoteList.Nodes(0)
+        Answer(Title("A"))
+        view.CMI_Properties.PerformClick()
+        ' The same dialog again, for a note whose icon is out of view: the old highlight is gone.
+        Dim note As TreeNode = view.NoteList.Nodes(0).Nodes(0)
         view.NoteList.SelectedNode = note
         Dim highlighted As Boolean
+        Dim stale As Boolean
         Answer(Sub(f)
                    Dim props As Properties = f
+                   stale = props.Hilighter.Visible
                    props.Btn_Date.PerformClick()
                    props.Scroll_Icons.Value = 20
                    GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(props.PB_Icon3, {EventArgs.Empty})
@@ -78,6 +84,7 @@ Public Class NoteTests
                    props.Btn_Okay.PerformClick()
                End Sub)
         view.CMI_Properties.PerformClick()
+        Assert.False(stale)
         Assert.True(highlighted)
         Assert.InRange(Date.Parse(note.Text), Now.AddMinutes(-1), Now)
         Assert.Equal(23, note.ImageIndex)

@@ -170,6 +170,11 @@ Public Class NoteView
 
             ' Write the file name to the preferences
             prefHandler.SetVal("LastFile", fileName)
+            prefHandler.SetVal("WindowTop", Me.Top.ToString())
+            prefHandler.SetVal("WindowLeft", Me.Left.ToString())
+            prefHandler.SetVal("WindowWidth", Me.Width.ToString())
+            prefHandler.SetVal("WindowHeight", Me.Height.ToString())
+            prefHandler.SetVal("SplitPosition", Splitter1.SplitPosition.ToString())
 
             ' Write the prefs file
             prefHandler.WritePrefs()

@@ -155,13 +155,13 @@ Public Class NoteView
             result = MsgBox("Save changes to current document?", MsgBoxStyle.YesNoCancel)
             If result = MsgBoxResult.Yes Then
                 SaveFile()
+                ' A cancelled Save As leaves the document modified, and the window open
+                keepGoingFlag = Not Modified
             ElseIf result = MsgBoxResult.Cancel Then
                 keepGoingFlag = False
             End If
         End If
 
-        ' If Yes was chosen on a never-saved document and the Save As dialog was cancelled, the
-        ' form still closes. LastFile is then written as "", so the next launch starts empty.
         If Not keepGoingFlag Then
             ' Raise the cancel flag
             e.Cancel = True
@@ -361,6 +361,8 @@ Public Class NoteView
 
         If result > 0 Then
 
+            ' The rejected file is not the document's, so the next Save asks for a name
+            fileName = ""
             If result = 1 Then
                 MsgBox("There were problems parsing the file.")
             ElseIf result = 2 Then
@@ -380,6 +382,8 @@ Public Class NoteView
             result = MsgBox("Save changes to current document first?", MsgBoxStyle.YesNoCancel)
             If result = MsgBoxResult.Yes Then
                 SaveFile()
+                ' A cancelled Save As leaves the document modified, and it is kept
+                keepGoingFlag = Not Modified
             ElseIf result = MsgBoxResult.Cancel Then
                 keepGoingFlag = False
             End If
@@ -484,139 +488,144 @@ Quit:   Return newnote
             xr.XmlResolver = Nothing
 
             Dim flagRead As Object = True
-            While xr.Read() And flagRead
-                If Not foundRoot Then ' Opening - has not found a noterrific document element yet
-                    ' Look for the root node
-                    If xr.NodeType = Xml.XmlNodeType.Element Then
-                        If xr.LocalName = "NoterrificDocument" Then
+            Try
+                While xr.Read() And flagRead
+                    If Not foundRoot Then ' Opening - has not found a noterrific document element yet
+                        ' Look for the root node
+                        If xr.NodeType = Xml.XmlNodeType.Element Then
+                            If xr.LocalName = "NoterrificDocument" Then
 
-                            ' Version check - is the version ok, or backwards compatible?
-                            Dim verstring As String = xr.GetAttribute("version")
-                            If Not IsNothing(verstring) Then
-                                ' Only an exact match with Sys_DocumentCompatible is accepted. A
-                                ' root without a version attribute is not accepted, and the load
-                                ' ends with result 1.
-                                If Convert.ToDouble(verstring) = Sys_DocumentCompatible Then
-                                    foundRoot = True
-                                Else
-                                    flagRead = False
-                                    result = 2
-                                End If
-                            End If
-
-                            ' Toggle the checkboxes setting
-                            Dim testdata As String
-                            testdata = xr.GetAttribute("checkboxes")
-                            If Not IsNothing(testdata) Then
-                                If testdata = "Yes" Then
-                                    DocCheckboxes = True
-                                Else
-                                    DocCheckboxes = False
-                                End If
-                            End If
-
-                            ' Toggle the icons setting
-                            testdata = xr.GetAttribute("icons")
-                            If Not IsNothing(testdata) Then
-                                If testdata = "Yes" Then
-                                    DocIcons = True
-                                Else
-                                    DocIcons = False
-                                End If
-                            End If
-
-                            ' Set the UID index which counts the note creations
-                            testdata = xr.GetAttribute("uidx")
-                            If Not IsNothing(testdata) Then
-                                uidIndex = Convert.ToInt32(testdata)
-                            End If
-
-                        End If
-                    End If
-                ElseIf trace = 0 Then
-                    ' In the DocumentRoot element - looking for NoteList
-                    If xr.NodeType = Xml.XmlNodeType.Element Then
-                        If xr.LocalName = "NoteList" Then
-                            ' trace is the depth of top-level notes. With NoterrificDocument at
-                            ' depth 0 and NoteList at depth 1, trace is 2. Anything read later at
-                            ' a smaller depth, such as the NoteList end tag, stops the loop, so
-                            ' NoteContent is never parsed here.
-                            trace = xr.Depth + 1 ' trace will remain this fixed number
-                        End If
-                    End If
-                ElseIf xr.Depth < trace Then
-                    ' Don't continue reading if invalid depth
-                    flagRead = False
-                Else
-                    ' In the NoteList element at depth trace - reading each note now
-                    NoteList.BeginUpdate() ' We are in NoteList, so do the treeview update
-                    ' hack of adding the node directly is telling the treeview to redraw
-                    ' each node in the treeview, which causes overhead, when that is not 
-                    ' needed for every single node - the node structure needs to be set
-                    ' first, and then the treeview updated
-
-                    If xr.NodeType = Xml.XmlNodeType.Element Then ' We are in an element
-                        If xr.LocalName = "Note" Then ' only accept note nodes
-
-                            ' handle root node specially - it has nothing to add to
-                            If xr.Depth = trace Then
-                                ' A note at depth trace is top level and has no parent to attach
-                                ' to. tracedepth records the depth of lastnote for the parent walk
-                                ' below.
-                                lastnote = CType(ExtractNoteTreeNode(xr), NoteTreeNode)
-                                If Not IsNothing(lastnote) Then
-                                    NoteList.Nodes.Add(lastnote)
-                                    ' Checked is applied only after the node is in the tree. The
-                                    ' AfterCheck this raises is ignored because ignoreChange is
-                                    ' set.
-                                    lastnote.Checked = lastnote.CheckMe
-                                    tracedepth = xr.Depth
-                                Else
-                                    ' The document is bogus
-                                    flagRead = False
-                                    result = 1
-                                End If
-                            Else
-
-                                ' New note - get the appropriate parent for it
-                                Dim parentnote As NoteTreeNode = lastnote
-                                ' Walk up from the previous note to find the new note's parent. If
-                                ' the new note is one level deeper (a child), the loop runs zero
-                                ' times and the parent is lastnote. At the same depth it runs
-                                ' once. For example, with lastnote at depth 4 and the new note at
-                                ' depth 3, it runs twice and reaches lastnote's grandparent.
-                                For int1 = tracedepth To xr.Depth Step -1
-                                    parentnote = parentnote.Parent
-                                Next
-                                newnote = CType(ExtractNoteTreeNode(xr), NoteTreeNode)
-                                If Not IsNothing(newnote) Then
-                                    parentnote.Nodes.Add(newnote)
-                                    newnote.Checked = newnote.CheckMe
-                                    ' A saved expanded state is applied only when a child is
-                                    ' attached, so a note without children is never expanded here.
-                                    If parentnote.ExpandMe And Not parentnote.IsExpanded Then
-                                        parentnote.Expand()
+                                ' Version check - is the version ok, or backwards compatible?
+                                Dim verstring As String = xr.GetAttribute("version")
+                                If Not IsNothing(verstring) Then
+                                    ' Only an exact match with Sys_DocumentCompatible is accepted. A
+                                    ' root without a version attribute is not accepted, and the load
+                                    ' ends with result 1.
+                                    If Convert.ToDouble(verstring) = Sys_DocumentCompatible Then
+                                        foundRoot = True
+                                    Else
+                                        flagRead = False
+                                        result = 2
                                     End If
-                                    lastnote = newnote
-                                    tracedepth = xr.Depth
-                                Else
-                                    ' The document is bogus
-                                    flagRead = False
-                                    result = 1
-
                                 End If
+
+                                ' Toggle the checkboxes setting
+                                Dim testdata As String
+                                testdata = xr.GetAttribute("checkboxes")
+                                If Not IsNothing(testdata) Then
+                                    If testdata = "Yes" Then
+                                        DocCheckboxes = True
+                                    Else
+                                        DocCheckboxes = False
+                                    End If
+                                End If
+
+                                ' Toggle the icons setting
+                                testdata = xr.GetAttribute("icons")
+                                If Not IsNothing(testdata) Then
+                                    If testdata = "Yes" Then
+                                        DocIcons = True
+                                    Else
+                                        DocIcons = False
+                                    End If
+                                End If
+
+                                ' Set the UID index which counts the note creations
+                                testdata = xr.GetAttribute("uidx")
+                                If Not IsNothing(testdata) Then
+                                    uidIndex = Convert.ToInt32(testdata)
+                                End If
+
+                            End If
+                        End If
+                    ElseIf trace = 0 Then
+                        ' In the DocumentRoot element - looking for NoteList
+                        If xr.NodeType = Xml.XmlNodeType.Element Then
+                            If xr.LocalName = "NoteList" Then
+                                ' trace is the depth of top-level notes. With NoterrificDocument at
+                                ' depth 0 and NoteList at depth 1, trace is 2. Anything read later at
+                                ' a smaller depth, such as the NoteList end tag, stops the loop, so
+                                ' NoteContent is never parsed here.
+                                trace = xr.Depth + 1 ' trace will remain this fixed number
+                            End If
+                        End If
+                    ElseIf xr.Depth < trace Then
+                        ' Don't continue reading if invalid depth
+                        flagRead = False
+                    Else
+                        ' In the NoteList element at depth trace - reading each note now
+                        NoteList.BeginUpdate() ' We are in NoteList, so do the treeview update
+                        ' hack of adding the node directly is telling the treeview to redraw
+                        ' each node in the treeview, which causes overhead, when that is not 
+                        ' needed for every single node - the node structure needs to be set
+                        ' first, and then the treeview updated
+
+                        If xr.NodeType = Xml.XmlNodeType.Element Then ' We are in an element
+                            If xr.LocalName = "Note" Then ' only accept note nodes
+
+                                ' handle root node specially - it has nothing to add to
+                                If xr.Depth = trace Then
+                                    ' A note at depth trace is top level and has no parent to attach
+                                    ' to. tracedepth records the depth of lastnote for the parent walk
+                                    ' below.
+                                    lastnote = CType(ExtractNoteTreeNode(xr), NoteTreeNode)
+                                    If Not IsNothing(lastnote) Then
+                                        NoteList.Nodes.Add(lastnote)
+                                        ' Checked is applied only after the node is in the tree. The
+                                        ' AfterCheck this raises is ignored because ignoreChange is
+                                        ' set.
+                                        lastnote.Checked = lastnote.CheckMe
+                                        tracedepth = xr.Depth
+                                    Else
+                                        ' The document is bogus
+                                        flagRead = False
+                                        result = 1
+                                    End If
+                                Else
+
+                                    ' New note - get the appropriate parent for it
+                                    Dim parentnote As NoteTreeNode = lastnote
+                                    ' Walk up from the previous note to find the new note's parent. If
+                                    ' the new note is one level deeper (a child), the loop runs zero
+                                    ' times and the parent is lastnote. At the same depth it runs
+                                    ' once. For example, with lastnote at depth 4 and the new note at
+                                    ' depth 3, it runs twice and reaches lastnote's grandparent.
+                                    For int1 = tracedepth To xr.Depth Step -1
+                                        parentnote = parentnote.Parent
+                                    Next
+                                    newnote = CType(ExtractNoteTreeNode(xr), NoteTreeNode)
+                                    If Not IsNothing(newnote) Then
+                                        parentnote.Nodes.Add(newnote)
+                                        newnote.Checked = newnote.CheckMe
+                                        ' A saved expanded state is applied only when a child is
+                                        ' attached, so a note without children is never expanded here.
+                                        If parentnote.ExpandMe And Not parentnote.IsExpanded Then
+                                            parentnote.Expand()
+                                        End If
+                                        lastnote = newnote
+                                        tracedepth = xr.Depth
+                                    Else
+                                        ' The document is bogus
+                                        flagRead = False
+                                        result = 1
+
+                                    End If
+                                End If
+
+                            Else
+                                ' The document is bogus
+                                flagRead = False
+                                result = 1
                             End If
 
-                        Else
-                            ' The document is bogus
-                            flagRead = False
-                            result = 1
                         End If
-
+                        NoteList.EndUpdate()
                     End If
-                    NoteList.EndUpdate()
-                End If
-            End While
+                End While
+            Catch ex As System.Xml.XmlException
+                ' A damaged or non-XML file is a parse problem
+                result = 1
+            End Try
 
             ' If the root was never found, and no other version was, there were problems reading the document
             If Not foundRoot AndAlso result = 0 Then
@@ -1008,6 +1017,8 @@ Found:
             result = MsgBox("Save changes to current document first?", MsgBoxStyle.YesNoCancel)
             If result = MsgBoxResult.Yes Then
                 SaveFile()
+                ' A cancelled Save As leaves the document modified, and it is kept
+                keepGoingFlag = Not Modified
             ElseIf result = MsgBoxResult.Cancel Then
                 keepGoingFlag = False
             End If

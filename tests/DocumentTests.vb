@@ -31,6 +31,13 @@ Public Class DocumentTests
         Answer(Press(DialogResult.No))
         view.MMI_New.PerformClick()
         Assert.Equal(0, view.NoteList.Nodes.Count)
+        ' Yes, then a cancelled Save As of a never-saved document, keeps it.
+        Answer(Title("C"))
+        Tool(view, 1)
+        Answer(Press(DialogResult.Yes), Press(DialogResult.Cancel))
+        view.MMI_New.PerformClick()
+        Assert.Equal({"Save changes to current document first?", "Save As"}, Said)
+        Assert.Equal(1, view.NoteList.Nodes.Count)
     End Sub
 
     <Fact>
@@ -49,6 +56,20 @@ Public Class DocumentTests
         Answer(Choose(Doc(Sample.Replace("0.5", "0.4"))), Press(DialogResult.OK))
         view.MMI_Open.PerformClick()
         Assert.Equal("The file was made with an incompatible version of Noterrific.", Said(1))
+        ' The rejected file is not the document's: Save asks for a name.
+        Answer(Press(DialogResult.Cancel))
+        view.MMI_Save.PerformClick()
+        Assert.Equal({"Save As"}, Said)
+        ' A damaged file is reported too, and later changes mark the document modified again.
+        Answer(Choose(Doc(Sample.Remove(100))), Press(DialogResult.OK))
+        view.MMI_Open.PerformClick()
+        Assert.Equal("There were problems parsing the file.", Said(1))
+        view.Opt_ShowChecks.PerformClick()
+        Assert.True(Modified(view))
+        ' Yes, then a cancelled Save As, opens nothing.
+        Answer(Press(DialogResult.Yes), Press(DialogResult.Cancel), Choose(Doc()))
+        view.MMI_Open.PerformClick()
+        Assert.Equal({"Save changes to current document first?", "Save As"}, Said)
     End Sub
 
     <Fact>
@@ -91,8 +112,15 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub ClosingAsksToSaveAndStoresTheLastFile()
+        ' Yes, then a cancelled Save As of a never-saved document, keeps the window open.
+        Dim view = Start()
+        view.Opt_ShowChecks.PerformClick()
+        Answer(Press(DialogResult.Yes), Press(DialogResult.Cancel))
+        view.MenuItem3.PerformClick()
+        Assert.Equal({"Save changes to current document?", "Save As"}, Said)
+        Assert.True(view.Visible)
         Dim name As String = Doc()
-        Dim view = Start(name)
+        view = Start(name)
         view.Opt_ShowChecks.PerformClick()
         Answer(Press(DialogResult.Cancel))
         view.MenuItem3.PerformClick()

@@ -33,7 +33,12 @@ Public Class Prefs
 
     'Constructor
     Sub New()
-        RegisterType()
+        ' A user without rights to the class registry still gets the preferences
+        Try
+            RegisterType()
+        Catch ex As UnauthorizedAccessException
+        Catch ex As Security.SecurityException
+        End Try
         ReadPrefs()
     End Sub
 
@@ -63,19 +68,22 @@ Public Class Prefs
             Dim XMLreader As XmlTextReader = New XmlTextReader(Me.FileName)
             ' With no resolver, external DTDs and entities are not fetched while reading.
             XMLreader.XmlResolver = Nothing
-            While XMLreader.Read()
-                If XMLreader.NodeType = XmlNodeType.Element AndAlso XMLreader.LocalName = "Value" AndAlso XMLreader.HasAttributes Then
-                    Dim key As String = XMLreader.GetAttribute("key")
-                    Dim val As String = XMLreader.GetAttribute("val")
-                    ' Value elements lacking either attribute are skipped.
-                    If Not IsNothing(key) And Not IsNothing(val) Then
-                        ' A key repeated in the file makes Add throw, so keys in the file must be
-                        ' unique.
-                        prefsHash.Add(key, val)
+            Try
+                While XMLreader.Read()
+                    If XMLreader.NodeType = XmlNodeType.Element AndAlso XMLreader.LocalName = "Value" AndAlso XMLreader.HasAttributes Then
+                        Dim key As String = XMLreader.GetAttribute("key")
+                        Dim val As String = XMLreader.GetAttribute("val")
+                        ' Value elements lacking either attribute are skipped.
+                        If Not IsNothing(key) And Not IsNothing(val) Then
+                            ' A key repeated in the file makes Add throw, so keys in the file must be
+                            ' unique.
+                            prefsHash.Add(key, val)
+                        End If
                     End If
-                End If
-            End While
-            XMLreader.Close()
+                End While
+            Finally
+                XMLreader.Close()
+            End Try
 
         End If
 

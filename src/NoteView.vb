@@ -413,34 +413,34 @@ Public Class NoteView
 
         ' This is declared without As, so the result is an Object and callers CType it. It returns
         ' Nothing when uid or name is missing, and in that case the UID is not added to UIDs.
-        Dim ui, un, uc, uch, ue As String
+        Dim idAttr, nameAttr, iconAttr, checkedAttr, expandedAttr As String
         Dim newnote As NoteTreeNode
 
         ' Extract the attributes
-        ui = xr.GetAttribute("uid")
-        un = xr.GetAttribute("name")
-        uc = xr.GetAttribute("icon")
-        uch = xr.GetAttribute("checked")
-        ue = xr.GetAttribute("expanded")
+        idAttr = xr.GetAttribute("uid")
+        nameAttr = xr.GetAttribute("name")
+        iconAttr = xr.GetAttribute("icon")
+        checkedAttr = xr.GetAttribute("checked")
+        expandedAttr = xr.GetAttribute("expanded")
 
         ' Set the data for each property that is obtained
-        If Not IsNothing(ui) And Not IsNothing(un) Then
-            newnote = New NoteTreeNode(un, ui, Me)
-            If Not IsNothing(uc) Then
+        If Not IsNothing(idAttr) And Not IsNothing(nameAttr) Then
+            newnote = New NoteTreeNode(nameAttr, idAttr, Me)
+            If Not IsNothing(iconAttr) Then
                 ' A non-numeric icon attribute makes Convert.ToInt16 throw instead of returning
                 ' Nothing.
-                newnote.ImageIndex = Convert.ToInt16(uc)
+                newnote.ImageIndex = Convert.ToInt16(iconAttr)
                 newnote.SelectedImageIndex = newnote.ImageIndex
             End If
-            If Not IsNothing(uch) Then
-                If (uch = "Yes") Then
+            If Not IsNothing(checkedAttr) Then
+                If (checkedAttr = "Yes") Then
                     newnote.CheckMe = True
                 Else
                     newnote.CheckMe = False
                 End If
             End If
-            If Not IsNothing(ue) Then
-                If (ue = "Yes") Then
+            If Not IsNothing(expandedAttr) Then
+                If (expandedAttr = "Yes") Then
                     newnote.ExpandMe = True
                 Else
                     newnote.ExpandMe = False
@@ -452,7 +452,7 @@ Public Class NoteView
         End If
 
         ' Add this UID to the list of UIDs
-        UIDs.Add(ui)
+        UIDs.Add(idAttr)
 
         ' Return the note, or Nothing if the file is corrupt
 Quit:   Return newnote
@@ -475,7 +475,7 @@ Quit:   Return newnote
         Dim trace As Integer = 0 ' Depth of the notes beneath the NoteList, 0 = NoteList not found yet
         Dim tracedepth As Integer = 0 ' Tracing depth in document
         Dim newnote, lastnote As NoteTreeNode
-        Dim int1 As Integer
+        Dim depth As Integer
 
         ' Start with a new file
         Me.NewFile()
@@ -590,7 +590,7 @@ Quit:   Return newnote
                                     ' times and the parent is lastnote. At the same depth it runs
                                     ' once. For example, with lastnote at depth 4 and the new note at
                                     ' depth 3, it runs twice and reaches lastnote's grandparent.
-                                    For int1 = tracedepth To xr.Depth Step -1
+                                    For depth = tracedepth To xr.Depth Step -1
                                         parentnote = parentnote.Parent
                                     Next
                                     newnote = CType(ExtractNoteTreeNode(xr), NoteTreeNode)
@@ -1054,18 +1054,18 @@ Found:
         ntn = CType(NoteList.SelectedNode, NoteTreeNode)
         ' Check if selected node is at the lowest level, if so shift indexes instead
         If Not IsNothing(ntn) Then
-            Dim inten As Integer
-            inten = ntn.Index
+            Dim oldIndex As Integer
+            oldIndex = ntn.Index
             If IsNothing(ntn.Parent) Then
                 ntn.Remove()
                 ' The index is captured before Remove. For example, a note at index 2 is removed
                 ' and reinserted at 1, just before its former previous sibling.
-                NoteList.Nodes.Insert(inten - 1, ntn)
+                NoteList.Nodes.Insert(oldIndex - 1, ntn)
             Else
                 Dim parent As NoteTreeNode
                 parent = CType(ntn.Parent, NoteTreeNode)
                 ntn.Remove()
-                parent.Nodes.Insert(inten - 1, ntn)
+                parent.Nodes.Insert(oldIndex - 1, ntn)
             End If
             ' Reselecting raises AfterSelect, which recomputes which move buttons apply at the new
             ' position.
@@ -1080,19 +1080,19 @@ Found:
         ' Check if selected node is at the lowest level, if so shift indexes instead
 
         If Not IsNothing(ntn) Then
-            Dim inten As Integer
-            inten = ntn.Index
+            Dim oldIndex As Integer
+            oldIndex = ntn.Index
             If IsNothing(ntn.Parent) Then
                 ntn.Remove()
                 ' After Remove, the next sibling shifts down into the old index. For example, a
                 ' note at 1 is removed, its next sibling moves to 1, and inserting at 2 places the
                 ' note after it.
-                NoteList.Nodes.Insert(inten + 1, ntn)
+                NoteList.Nodes.Insert(oldIndex + 1, ntn)
             Else
                 Dim parent As NoteTreeNode
                 parent = CType(ntn.Parent, NoteTreeNode)
                 ntn.Remove()
-                parent.Nodes.Insert(inten + 1, ntn)
+                parent.Nodes.Insert(oldIndex + 1, ntn)
             End If
             NoteList.SelectedNode = ntn
         End If
@@ -1127,20 +1127,20 @@ Found:
         ' Check if selected node is at the lowest level, if so shift indexes instead
         If Not IsNothing(ntn) Then
             If IsNothing(ntn.Parent) Then
-                Dim inten As Integer
-                inten = ntn.Index
+                Dim oldIndex As Integer
+                oldIndex = ntn.Index
                 ntn.Remove()
-                ' The note becomes the last child of its previous sibling. inten - 1 stays valid
+                ' The note becomes the last child of its previous sibling. oldIndex - 1 stays valid
                 ' after Remove because earlier siblings do not shift, and Down Level is enabled
                 ' only when the index is above 0.
-                NoteList.Nodes.Item(inten - 1).Nodes.Add(ntn)
+                NoteList.Nodes.Item(oldIndex - 1).Nodes.Add(ntn)
             Else
-                Dim inten As Integer
-                inten = ntn.Index
+                Dim oldIndex As Integer
+                oldIndex = ntn.Index
                 Dim parent As NoteTreeNode
                 parent = CType(ntn.Parent, NoteTreeNode)
                 ntn.Remove()
-                parent.Nodes.Item(inten - 1).Nodes.Add(ntn)
+                parent.Nodes.Item(oldIndex - 1).Nodes.Add(ntn)
             End If
             NoteList.SelectedNode = ntn
         End If
@@ -1225,8 +1225,8 @@ Found:
     ' Read a note with a given UID from the file; return "" if not found
     Private Function ReadNoteFromFile(ByVal uid As String) As String
 
-        Dim found As Boolean
-        Dim ui As String
+        Dim searching As Boolean
+        Dim idAttr As String
         Dim retValue As String = ""
 
         ' If the file doesn't exist, then return ""
@@ -1239,17 +1239,17 @@ Found:
         ' XmlResolver is Nothing, so external DTDs or entities referenced by the file are not
         ' resolved.
         reader.XmlResolver = Nothing
-        ' found is true while still searching. It turns false at the first matching uid, which
-        ' ends the loop, so the first Content with that uid wins.
-        found = True
-        While reader.Read() And found
+        ' searching turns false at the first matching uid, which ends the loop, so the first
+        ' Content with that uid wins.
+        searching = True
+        While reader.Read() And searching
             If reader.NodeType = Xml.XmlNodeType.Element Then
                 If reader.LocalName = "Content" Then
-                    ui = reader.GetAttribute("uid")
-                    If Not IsNothing(ui) Then
-                        If ui = uid Then
+                    idAttr = reader.GetAttribute("uid")
+                    If Not IsNothing(idAttr) Then
+                        If idAttr = uid Then
                             retValue = reader.ReadString()
-                            found = False
+                            searching = False
                         End If
                     End If
                 End If

@@ -56,17 +56,17 @@ Public Class PrefWin
 
         ' An unknown value checks no radio button. Closing then skips OnLaunchAction and the
         ' stored value is kept.
-        Dim rmt As String = prefHandler.GetVal("OnLaunchAction", "OpenLast")
+        Dim launchAction As String = prefHandler.GetVal("OnLaunchAction", "OpenLast")
 
-        If rmt = "OpenLast" Then
+        If launchAction = "OpenLast" Then
 
             Me.Radio_LastFile.Checked = True
 
-        ElseIf rmt = "EmptyFile" Then
+        ElseIf launchAction = "EmptyFile" Then
 
             Me.Radio_NewFile.Checked = True
 
-        ElseIf rmt = "OpenFile" Then
+        ElseIf launchAction = "OpenFile" Then
 
             Me.Radio_OpenFile.Checked = True
 

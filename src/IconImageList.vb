@@ -98,7 +98,7 @@ Public Class IconImageList
 	''' Toolbar indices follow the Add order: 0 disk, 1 sibling, 2 child, 3 properties, 4 uplist, 5
 	''' downlist, 6 uplevel, 7 downlevel. New icons go at the end for the same reason as above.
 	''' </summary>
-	Public Function GetToolbarImageList()
+	Public Function GetToolbarImageList() As ImageList
 		Dim imgs As New ImageList
 		' Resources are looked up in the assembly of the runtime type of Me. That is this assembly
 		' unless a subclass is declared in another one.

@@ -409,10 +409,9 @@ Public Class NoteView
 
     ' Given an XMLTextReader positioned at a note object, extract the
     ' data into a note and return it
-    Private Function ExtractNoteTreeNode(ByRef xr As System.Xml.XmlTextReader)
+    Private Function ExtractNoteTreeNode(ByRef xr As System.Xml.XmlTextReader) As NoteTreeNode
 
-        ' This is declared without As, so the result is an Object and callers CType it. It returns
-        ' Nothing when uid or name is missing, and in that case the UID is not added to UIDs.
+        ' Returns Nothing when uid or name is missing, and in that case the UID is not added to UIDs.
         Dim idAttr, nameAttr, iconAttr, checkedAttr, expandedAttr As String
         Dim newnote As NoteTreeNode
 
@@ -487,7 +486,7 @@ Quit:   Return newnote
             Dim xr As System.Xml.XmlTextReader = New System.Xml.XmlTextReader(fname)
             xr.XmlResolver = Nothing
 
-            Dim flagRead As Object = True
+            Dim flagRead As Boolean = True
             Try
                 While xr.Read() And flagRead
                     If Not foundRoot Then ' Opening - has not found a noterrific document element yet
@@ -568,7 +567,7 @@ Quit:   Return newnote
                                     ' A note at depth trace is top level and has no parent to attach
                                     ' to. tracedepth records the depth of lastnote for the parent walk
                                     ' below.
-                                    lastnote = CType(ExtractNoteTreeNode(xr), NoteTreeNode)
+                                    lastnote = ExtractNoteTreeNode(xr)
                                     If Not IsNothing(lastnote) Then
                                         NoteList.Nodes.Add(lastnote)
                                         ' Checked is applied only after the node is in the tree. The
@@ -593,7 +592,7 @@ Quit:   Return newnote
                                     For depth = tracedepth To xr.Depth Step -1
                                         parentnote = parentnote.Parent
                                     Next
-                                    newnote = CType(ExtractNoteTreeNode(xr), NoteTreeNode)
+                                    newnote = ExtractNoteTreeNode(xr)
                                     If Not IsNothing(newnote) Then
                                         parentnote.Nodes.Add(newnote)
                                         newnote.Checked = newnote.CheckMe
@@ -673,7 +672,7 @@ Quit:   Return newnote
         ' Handle showing/hiding context menu items that don't apply
         ' For example disable NewSibling if there are no notes
         Dim ntn As NoteTreeNode
-        ntn = CType(NoteList.SelectedNode(), NoteTreeNode)
+        ntn = CType(NoteList.SelectedNode, NoteTreeNode)
         If Not IsNothing(ntn) And NoteList.Nodes.Count > 0 Then
 
             CMI_NewChild.Enabled = True

@@ -52,7 +52,7 @@ Public Class Clipboard
                 EmptyClipboard()
                 ' One extra character holds the terminator: "abc" with two-byte chars needs
                 ' (3+1)*2 = 8 bytes.
-                Dim ptrCopy As IntPtr = LocalAlloc(0, (Value.ToCharArray().Length + 1) * 2)
+                Dim ptrCopy As IntPtr = LocalAlloc(0, (Value.Length + 1) * 2)
                 If ptrCopy <> IntPtr.Zero Then
                     Marshal.Copy(Value.ToCharArray(), 0, ptrCopy, Value.Length)
                     ' Writes the null terminator after the last character, at byte 6 for "abc".

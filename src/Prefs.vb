@@ -45,9 +45,7 @@ Public Class Prefs
     'Returns the path of the config file.
     Public ReadOnly Property FileName() As String
         Get
-            Dim strFileName As String
-            strFileName = Path.Combine(Application.StartupPath, "Noterrific Prefs.xml")
-            Return strFileName
+            Return Path.Combine(Application.StartupPath, "Noterrific Prefs.xml")
         End Get
     End Property
 
@@ -123,27 +121,27 @@ Public Class Prefs
         Dim currentKey As String
         ' A Nothing encoding writes UTF-8. The file is replaced whole, so only keys in the table
         ' survive.
-        Dim XMlWriter As XmlTextWriter = New XmlTextWriter(Me.FileName, Nothing)
+        Dim XMLwriter As XmlTextWriter = New XmlTextWriter(Me.FileName, Nothing)
 
-        XMlWriter.Formatting = Xml.Formatting.Indented 'We indent to make it easier to edit in NotePad or wherever, in case that ever becomes necessary.
-        XMlWriter.Indentation = 1                      'Aesthetic reasons...
-        XMlWriter.IndentChar = Chr(9)
+        XMLwriter.Formatting = Xml.Formatting.Indented 'We indent to make it easier to edit in NotePad or wherever, in case that ever becomes necessary.
+        XMLwriter.Indentation = 1                      'Aesthetic reasons...
+        XMLwriter.IndentChar = Chr(9)
 
-        XMlWriter.WriteStartElement("NoterrificPrefs")   'Standard XML root element.
+        XMLwriter.WriteStartElement("NoterrificPrefs")   'Standard XML root element.
 
         'we write a bunch of <Value key="mykey" val="myval"> elements.
 
         For Each currentKey In prefsHash.Keys
             ' Order follows Hashtable enumeration, not insertion, so it may change between saves.
-            XMlWriter.WriteStartElement("Value")
-            XMlWriter.WriteAttributeString("key", currentKey)
-            XMlWriter.WriteAttributeString("val", prefsHash(currentKey))
-            XMlWriter.WriteEndElement()
+            XMLwriter.WriteStartElement("Value")
+            XMLwriter.WriteAttributeString("key", currentKey)
+            XMLwriter.WriteAttributeString("val", prefsHash(currentKey))
+            XMLwriter.WriteEndElement()
         Next
 
-        XMlWriter.WriteEndElement()
-        XMlWriter.Flush()
-        XMlWriter.Close()
+        XMLwriter.WriteEndElement()
+        XMLwriter.Flush()
+        XMLwriter.Close()
 
     End Sub
 

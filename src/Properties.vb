@@ -8,8 +8,8 @@ Partial Public Class Properties
 
         'Add any initialization after the InitializeComponent() call
         IconList = New IconImageList().GetIconImageList()
-        ' A scroll bar's Value stops at Maximum - LargeChange + 1. With 80 icons (Maximum 79), it
-        ' stops at 69, so slots 0 to 10 show icons 69 to 79.
+        ' A scroll bar's Value stops at Maximum - LargeChange + 1. With 66 icons (Maximum 65), it
+        ' stops at 55, so slots 0 to 10 show icons 55 to 65.
         Me.Scroll_Icons.Maximum = IconList.Images.Count - 1
         Me.Scroll_Icons.LargeChange = 11
 
